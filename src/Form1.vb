@@ -64,7 +64,7 @@ Public Class Form1
                 commtype = Val(1261)
                 txtIPAddress.Text = dre.Item("IP")
             Else
-                lblMessage.Text = "دستگاهی تعریف نشده است" + DevType
+                lblMessage.Text = "دستگاهی تعریف نشده است" & DevType
                 lstEnrollData.Items.Add(lblMessage.Text)
                 objcon.Close()
                 dre.Close()
@@ -83,6 +83,7 @@ Public Class Form1
         ' A positive handle means the link is open; zero or below is a result code, checked at the
         ' If further down.
         gnCommHandleIndex = FK_ConnectNet(vnMachineNumber, additionalparameter, Port, nTimeOut, nProtocolType, commkey, commtype)
+        fnCommHandleIndex = gnCommHandleIndex : mnCommHandleIndex = gnCommHandleIndex
         DevSerialOk = False
         ' A result of 1 means the product data was read. Only then is the serial compared with the
         ' licensed device list.
@@ -1149,7 +1150,7 @@ Public Class Form1
                     vnMachineNumber1 = dre.Item("MachineNumber")
                     commtype = Val(1261)
                 Else
-                    lblMessage.Text = "دستگاهی تعریف نشده است" + DevType
+                    lblMessage.Text = "دستگاهی تعریف نشده است" & DevType
                     lstEnrollData.Items.Add(lblMessage.Text)
                     objcon.Close()
                     dre.Close()
@@ -1157,6 +1158,7 @@ Public Class Form1
                 End If
             End If
             gnCommHandleIndex = FK_ConnectUSB(vnMachineNumber1, commtype) 'Open the device communication firstly.
+            fnCommHandleIndex = gnCommHandleIndex : mnCommHandleIndex = gnCommHandleIndex
             Dim FnResult As Long
             Dim str As String
             If gnCommHandleIndex > 0 Then
@@ -1209,6 +1211,7 @@ Public Class Form1
             commtype = Val(1261)
 
             gnCommHandleIndex = FK_ConnectUSB(vnMachineNumber1, commtype) 'Open the device communication firstly.
+            fnCommHandleIndex = gnCommHandleIndex : mnCommHandleIndex = gnCommHandleIndex
             Dim FnResult As Long
 
             If gnCommHandleIndex > 0 Then
