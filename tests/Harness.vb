@@ -60,6 +60,7 @@ Public MustInherit Class FormTest
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Form IsNot Nothing Then Form.Dispose()
+        Answers.Clear()
         Directory.SetCurrentDirectory(OldFolder)
     End Sub
 
@@ -74,12 +75,12 @@ Public MustInherit Class FormTest
     End Sub
 
     ' Settings for the stand-in, saved the way the settings panel saves them.
-    Protected Sub Settings(Optional ByVal password As String = "1")
+    Protected Sub Settings()
         Using f As New Form1()
             f.Show()
             f.TextBox2.Text = "."
             f.TextBox3.Text = "sa"
-            f.TextBox4.Text = password
+            f.TextBox4.Text = "1"
             f.Button4.PerformClick()
         End Using
     End Sub
@@ -96,19 +97,34 @@ Public MustInherit Class FormTest
         Application.DoEvents()
     End Sub
 
-    ' Answers the next modal dialog with the button whose text is given, from a timer started first.
+    Private Shared ReadOnly Answers As New Queue(Of String())
+    Private Shared Answering As Timer
+    Private Shared Answered, Seen As Form
+    ' The title of the last dialog answered.
+    Protected Shared LastDialog As String
+
+    ' Answers the next modal dialog with the button whose text is given (after typing the file
+    ' name, in a file dialog), from a timer that keeps ticking inside the dialog's loop.
     Protected Shared Sub Answer(ByVal buttonText As String, Optional ByVal fileName As String = Nothing)
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               Dim dialog = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) Not TypeOf f Is Form1)
-                               If dialog Is Nothing Then Return
-                               t.Stop()
-                               For Each c In All(dialog)
-                                   If fileName IsNot Nothing AndAlso TypeOf c Is ComboBox Then c.Text = fileName
-                               Next
-                               All(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = buttonText).PerformClick()
-                           End Sub
-        t.Start()
+        If Answering Is Nothing Then
+            Answering = New Timer With {.Interval = 100}
+            AddHandler Answering.Tick, AddressOf AnswerDialog
+            Answering.Start()
+        End If
+        Answers.Enqueue({buttonText, fileName})
+    End Sub
+
+    Private Shared Sub AnswerDialog(sender As Object, e As EventArgs)
+        ' Mono's file dialog keeps its answer but stays open until it is hidden.
+        If Answered IsNot Nothing AndAlso Answered.Visible AndAlso Answered.DialogResult <> DialogResult.None Then Answered.Hide()
+        Dim dialog = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) Not TypeOf f Is Form1 AndAlso f.Visible)
+        If dialog Is Nothing OrElse dialog Is Answered OrElse Answers.Count = 0 Then Return
+        If dialog IsNot Seen Then Seen = dialog : Return
+        Dim a = Answers.Dequeue()
+        Answered = dialog
+        LastDialog = dialog.Text
+        If a(1) IsNot Nothing Then All(dialog).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = a(1)
+        All(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = a(0)).PerformClick()
     End Sub
 
     Private Shared Function All(ByVal c As Control) As IEnumerable(Of Control)
