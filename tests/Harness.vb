@@ -1,7 +1,5 @@
 ' Test helpers: the SQL Server stand-in for the whole run, a working folder and device file for
 ' each test, and answers to modal dialogs.
-Imports System.Data.SqlClient
-Imports System.Net.Sockets
 
 <CollectionDefinition("db")>
 Public Class DbCollection

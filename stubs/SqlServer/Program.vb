@@ -3,13 +3,6 @@
 ' the SQL to SQLite (Microsoft.Data.Sqlite). Only "select top N" is rewritten, as LIMIT N.
 ' Start: dotnet run --project stubs/SqlServer -- db=FILE [port=1433] [user=sa] [password=1] [SQL files]
 ' A new database file gets src/GBGVKH.sql and then the SQL files named.
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Text
-Imports System.Text.RegularExpressions
-Imports System.Threading
-Imports Microsoft.Data.Sqlite
 
 Module Program
     Private Const PacketSize As Integer = 4096
