@@ -23,14 +23,16 @@ Public Module FKAttend
         Return ""
     End Function
 
-    ' Rewrites the device file: Name=Value lines first (key replaced by value), then the log
-    ' records unless dropLog is set.
+    ' Rewrites the device file: Name=Value lines first (key, when given, set to value), then the
+    ' log records unless dropLog is set.
     Private Sub WriteDevice(ByVal key As String, ByVal value As String, Optional ByVal dropLog As Boolean = False)
         Dim lines = File.ReadAllLines(DeviceFile()).Where(Function(l) l.Trim() <> "").ToList()
         Dim settings = lines.Where(Function(l) l.Contains("=")).ToList()
         Dim records = If(dropLog, New List(Of String), lines.Where(Function(l) Not l.Contains("=")).ToList())
-        Dim i As Integer = settings.FindIndex(Function(l) l.StartsWith(key & "="))
-        If i >= 0 Then settings(i) = key & "=" & value Else settings.Add(key & "=" & value)
+        If key IsNot Nothing Then
+            Dim i As Integer = settings.FindIndex(Function(l) l.StartsWith(key & "="))
+            If i >= 0 Then settings(i) = key & "=" & value Else settings.Add(key & "=" & value)
+        End If
         File.WriteAllLines(DeviceFile(), settings.Concat(records))
     End Sub
 
@@ -125,7 +127,7 @@ Public Module FKAttend
 
     Public Function FK_EmptyGeneralLogData(ByVal anHandleIndex As Integer) As Integer
         If Not OpenHandles.Contains(anHandleIndex) Then Return -1
-        WriteDevice("Managers", Setting("Managers"), True)
+        WriteDevice(Nothing, Nothing, True)
         Return 1
     End Function
 
