@@ -450,10 +450,10 @@ Partial Class Form1
         Me.TextBox4.Location = New System.Drawing.Point(0, 74)
         Me.TextBox4.MaxLength = 0
         Me.TextBox4.Name = "TextBox4"
+        Me.TextBox4.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
         Me.TextBox4.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.TextBox4.Size = New System.Drawing.Size(136, 22)
         Me.TextBox4.TabIndex = 78
-        Me.TextBox4.Text = "1"
         '
         'TextBox3
         '
@@ -468,7 +468,6 @@ Partial Class Form1
         Me.TextBox3.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.TextBox3.Size = New System.Drawing.Size(136, 22)
         Me.TextBox3.TabIndex = 77
-        Me.TextBox3.Text = "sa"
         '
         'TextBox2
         '

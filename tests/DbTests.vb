@@ -17,6 +17,7 @@ Public Class DbTests
     Public Sub SavedSettingsHideThePanelOnlyWhenTheLoginIsTaken()
         Database(7)
         Start()
+        Form.TextBox3.Text = "sa"
         Form.TextBox4.Text = "wrong"
         Form.Button4.PerformClick()
         Assert.True(Form.Panel1.Visible)

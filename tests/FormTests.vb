@@ -10,5 +10,7 @@ Public Class FormTests
         Assert.True(Form.Panel1.Visible)
         Assert.Equal("تنظیمات اتصال را انجام دهید", Form.lblMessage.Text)
         Assert.Equal(2, Form.lstEnrollData.Items.Count)
+        Assert.Equal({"", ""}, {Form.TextBox3.Text, Form.TextBox4.Text})
+        Assert.Equal("*"c, Form.TextBox4.PasswordChar)
     End Sub
 End Class
