@@ -378,9 +378,9 @@ Public Class Form1
 
             ' Before we can collect the transaction We must call enableDevice
             FnResult = FK_EnableDevice(fnCommHandleIndex, 0)
-            ' A result of 0 means the device did not answer. The method leaves before the cursor
-            ' changes, so nothing has to be restored.
-            If (FnResult = 0) Then
+            ' A result other than 1 means the device did not answer or refused. The method leaves
+            ' before the cursor changes, so nothing has to be restored.
+            If (FnResult <> 1) Then
                 lblMessage.Text = "No Device"
                 lstEnrollData.Items.Add(lblMessage.Text)
                 Exit Sub
@@ -942,8 +942,8 @@ Public Class Form1
         cmdOpenComm_Click(Nothing, e)
         If DevSerialOk Then
             Button1_Click(Nothing, e)
-            cmdCloseComm_Click(Nothing, e)
         End If
+        cmdCloseComm_Click(Nothing, e)
 
     End Sub
 
@@ -1175,6 +1175,7 @@ Public Class Form1
                 If (FnResult <> 1) Then
                     lblMessage.Text = "No Device"
                     cmdBenumbManager.Enabled = True
+                    dre.Close()
                     Exit Sub
                 End If
                 FnResult = FK_BenumbAllManager(CLng(mnCommHandleIndex))
