@@ -812,9 +812,10 @@ Public Class Form1
                         Exit Do
                     End If
                     strDate = Trim(strDate)
-                    FuncSaveToDB(stdate, START, dwSEnrollNumber, nInOutMode)
+                    Integer.TryParse(strDate, stdate)
+                    FuncSaveToDB(stdate, START.ToString("yyyy/MM/dd HH:mm:ss"), dwSEnrollNumber, nInOutMode)
                     FnResult = funcShowGeneralLogDataToGrid(Count, strDate, stdate _
-                            , dwSEnrollNumber, nInOutMode, CStr(START))
+                            , dwSEnrollNumber, nInOutMode, START.ToString("yyyy/MM/dd HH:mm:ss"))
                     If FnResult = 0 Then
                         Exit Do
                     End If
@@ -838,9 +839,9 @@ Public Class Form1
 
                         Exit Do
                     End If
-                    FuncSaveToDB(stdate, START, dwSEnrollNumber, nInOutMode)
+                    FuncSaveToDB(stdate, START.ToString("yyyy/MM/dd HH:mm:ss"), dwSEnrollNumber, nInOutMode)
                     FnResult = funcShowGeneralLogDataToGrid(Count, strDate, stdate _
-                                            , dwSEnrollNumber, nInOutMode, CStr(START))
+                                            , dwSEnrollNumber, nInOutMode, START.ToString("yyyy/MM/dd HH:mm:ss"))
                     If FnResult = 0 Then
                         Exit Do
                     End If

@@ -97,7 +97,20 @@ Public Class DeviceTests
         Assert.Equal(4, Form.gridLogView.Items.Count)
         Assert.Equal("1", Form.LblRe.Text)
         Assert.Equal(3, CInt(SqlStandIn.Query("select count(*) from ACCHECKINOUT")))
+        Assert.Equal("2026/12/01", Form.gridLogView.Items(0).SubItems(1).Text)
+        Assert.Equal(1, CInt(SqlStandIn.Query("select count(*) from ACCHECKINOUT where USERID = 1002 and CHECKTIME = '2026/12/01 07:52:40'")))
         Assert.Equal("تخلیه فلش 2", SqlStandIn.Query("select LastGetdataType from university"))
+    End Sub
+
+    <Fact>
+    Public Sub AUsbLogFileWithStringIDsKeepsTheNumericOnes()
+        Connected()
+        Dim logFile = Path.Combine(Folder, "GLog.txt")
+        File.WriteAllLines(logFile, {Records(0), "A7,1,1,2026/12/01 07:45:12"})
+        Answer("Open", logFile)
+        Form.cmdUSBGetAllData.PerformClick()
+        Assert.Equal(1, CInt(SqlStandIn.Query("select count(*) from ACCHECKINOUT where USERID = 1001 and CHECKTIME = '2026/12/01 07:45:12'")))
+        Assert.Equal("1001", Form.gridLogView.Items(0).Text)
     End Sub
 
     <Fact>
