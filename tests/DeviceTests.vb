@@ -12,6 +12,14 @@ Public Class DeviceTests
         Start(licensed)
     End Sub
 
+    ' Answers the file dialog of "USB خواندن از" with a GLog.txt of these lines.
+    Private Sub ReadUsbFile(ParamArray lines As String())
+        Dim logFile = Path.Combine(Folder, "GLog.txt")
+        File.WriteAllLines(logFile, lines)
+        Answer("Open", logFile)
+        Form.cmdUSBGetAllData.PerformClick()
+    End Sub
+
     Private Function DeviceLines() As String()
         Return File.ReadAllLines(DeviceFile)
     End Function
@@ -89,10 +97,7 @@ Public Class DeviceTests
     <Fact>
     Public Sub AUsbLogFileReachesTheDatabase()
         Connected()
-        Dim logFile = Path.Combine(Folder, "GLog.txt")
-        File.WriteAllLines(logFile, Records.Concat({Records(0)}))
-        Answer("Open", logFile)
-        Form.cmdUSBGetAllData.PerformClick()
+        ReadUsbFile(Records.Concat({Records(0)}).ToArray())
         Assert.Equal("اطلاعات از فایل فلش تخلیه شد.", Form.lblMessage.Text)
         Assert.Equal(4, Form.gridLogView.Items.Count)
         Assert.Equal("1", Form.LblRe.Text)
@@ -105,10 +110,7 @@ Public Class DeviceTests
     <Fact>
     Public Sub AUsbLogFileWithStringIDsKeepsTheNumericOnes()
         Connected()
-        Dim logFile = Path.Combine(Folder, "GLog.txt")
-        File.WriteAllLines(logFile, {Records(0), "A7,1,1,2026/12/01 07:45:12"})
-        Answer("Open", logFile)
-        Form.cmdUSBGetAllData.PerformClick()
+        ReadUsbFile(Records(0), "A7,1,1,2026/12/01 07:45:12")
         Assert.Equal(1, CInt(SqlStandIn.Query("select count(*) from ACCHECKINOUT where USERID = 1001 and CHECKTIME = '2026/12/01 07:45:12'")))
         Assert.Equal("1001", Form.gridLogView.Items(0).Text)
     End Sub
@@ -116,10 +118,7 @@ Public Class DeviceTests
     <Fact>
     Public Sub AUsbLogFileThatDoesNotLoadOrACancelStoresNothing()
         Connected()
-        Dim logFile = Path.Combine(Folder, "GLog.txt")
-        File.WriteAllLines(logFile, {Records(0), "not a record"})
-        Answer("Open", logFile)
-        Form.cmdUSBGetAllData.PerformClick()
+        ReadUsbFile(Records(0), "not a record")
         Assert.Equal(ReturnResultPrint(-5), Form.lblMessage.Text)
         Answer("Cancel")
         Form.cmdUSBGetAllData.PerformClick()
