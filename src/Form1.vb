@@ -748,7 +748,7 @@ Public Class Form1
     ''' Loads a general log file copied from the device, then reads it with the string-ID call when
     ''' the SDK reports support for it. Count starts at 1 here.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUSBGetAllData.Click
+    Private Sub cmdUSBGetAllData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUSBGetAllData.Click
         LblRe.Text = "0"
         lblAll.Text = "0"
         gridLogView.Items.Clear()
@@ -892,7 +892,7 @@ Public Class Form1
     ''' Erases every log record on the device after a Yes. Cancel and No both leave without touching
     ''' the device.
     ''' </summary>
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
         Dim ans As Integer = MessageBox.Show("تمامی ترددها از روی دستگاه حذف خواهد شد. آیا مطمئن هستید؟", "تایید حذف اطلاعات دستگاه", MessageBoxButtons.YesNoCancel)
         If ans = DialogResult.Cancel Then Exit Sub
@@ -952,7 +952,7 @@ Public Class Form1
     ''' Removes the manager locks on the device after a Yes. The device is disabled for the call and
     ''' enabled again afterwards.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBenumbManager.Click
+    Private Sub cmdBenumbManager_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBenumbManager.Click
         Dim FnResult As Long
         Dim ans As Integer = MessageBox.Show("قفل منوی دستگاه حذف خواهد شد. آیا مطمئن هستید؟", "تایید حذف اطلاعات دستگاه", MessageBoxButtons.YesNoCancel)
         If ans = DialogResult.Cancel Then Exit Sub
@@ -1102,7 +1102,7 @@ Public Class Form1
     ''' Sets the device clock to this PC's local time. The device is disabled for the call and
     ''' enabled again afterwards.
     ''' </summary>
-    Private Sub SetDateTime_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetDeviceTime.Click
+    Private Sub cmdSetDeviceTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetDeviceTime.Click
         Dim FnResult As Integer
 
         cmdSetDeviceTime.Enabled = False
@@ -1132,7 +1132,7 @@ Public Class Form1
     ''' Connects over USB to the machine selected in AcSet_table, then removes the manager locks on
     ''' it. Only ProductType 9 is accepted.
     ''' </summary>
-    Private Sub Button3_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim ans As Integer = MessageBox.Show("قفل منوی دستگاه حذف خواهد شد. آیا مطمئن هستید؟", "تایید حذف اطلاعات دستگاه", MessageBoxButtons.YesNoCancel)
         If ans = DialogResult.Cancel Then Exit Sub
         If ans = DialogResult.No Then Exit Sub
