@@ -11,7 +11,6 @@ Imports System.Runtime.Serialization.Formatters.Binary
 ''' </summary>
 Public Class Form1
 
-    Private mnCommHandleIndex As Long
     Private mnGridHeight As Integer
     Dim mngrdIndex As Integer
     Public objcon As New SqlClient.SqlConnection
@@ -19,7 +18,6 @@ Public Class Form1
     Public gnCommHandleIndex As Long
     Public gbOpenFlag As Boolean
     Public DevSerialOk As Boolean
-    Private fnCommHandleIndex As Long
     Private fnMachineNumber As Integer
     Private Const DEF_MAX_LOGCOUNT As Long = 200000
     Private Const DEF_MAX_DISPCOUNT As Long = 30000
@@ -83,7 +81,6 @@ Public Class Form1
         ' A positive handle means the link is open; zero or below is a result code, checked at the
         ' If further down.
         gnCommHandleIndex = FK_ConnectNet(vnMachineNumber, additionalparameter, Port, nTimeOut, nProtocolType, commkey, commtype)
-        fnCommHandleIndex = gnCommHandleIndex : mnCommHandleIndex = gnCommHandleIndex
         DevSerialOk = False
         ' A result of 1 means the product data was read. Only then is the serial compared with the
         ' licensed device list.
@@ -166,7 +163,7 @@ Public Class Form1
 
         strTemp = Space(256)
 
-        FnResult = FK_GetProductData(CInt(fnCommHandleIndex), CInt(anIndex), strTemp)
+        FnResult = FK_GetProductData(gnCommHandleIndex, anIndex, strTemp)
         If (FnResult <> 1) Then
             lblMessage.Text = ReturnResultPrint(FnResult)
 
@@ -377,7 +374,7 @@ Public Class Form1
         Else
 
             ' Before we can collect the transaction We must call enableDevice
-            FnResult = FK_EnableDevice(fnCommHandleIndex, 0)
+            FnResult = FK_EnableDevice(gnCommHandleIndex, 0)
             ' A result other than 1 means the device did not answer or refused. The method leaves
             ' before the cursor changes, so nothing has to be restored.
             If (FnResult <> 1) Then
@@ -393,7 +390,7 @@ Public Class Form1
         If abUSBFlag Then
         Else
             i = 0
-            FnResult = FK_LoadGeneralLogData(CLng(fnCommHandleIndex), i)
+            FnResult = FK_LoadGeneralLogData(gnCommHandleIndex, i)
         End If
 
         If FnResult <> 1 Then
@@ -406,7 +403,7 @@ Public Class Form1
 
             Count = 0
             Do
-                FnResult = FK_GetGeneralLogData(CInt(fnCommHandleIndex), dwSEnrollNumber _
+                FnResult = FK_GetGeneralLogData(gnCommHandleIndex, dwSEnrollNumber _
                 , nVerifyMode, nInOutMode, stdate)
 
                 ' The date is formatted before the result is checked. On the final call, which
@@ -500,7 +497,7 @@ Public Class Form1
 
         ' Re-enables the device only on the path that disabled it.
         If Not abUSBFlag Then
-            FnResult = FK_EnableDevice(fnCommHandleIndex, 1)
+            FnResult = FK_EnableDevice(gnCommHandleIndex, 1)
         End If
 
     End Sub
@@ -787,7 +784,7 @@ Public Class Form1
         Cursor = Cursors.WaitCursor
         Application.DoEvents()
 
-        FnResult = FK_USBLoadGeneralLogDataFromFile(CLng(mnCommHandleIndex), aStrPath)
+        FnResult = FK_USBLoadGeneralLogDataFromFile(gnCommHandleIndex, aStrPath)
 
         If FnResult <> 1 Then
             lblMessage.Text = ReturnResultPrint(FnResult)
@@ -796,14 +793,14 @@ Public Class Form1
             Application.DoEvents()
 
             Count = 1
-            If FK_GetLogDataIsSupportStringID(CLng(mnCommHandleIndex)) = 1 Then
+            If FK_GetLogDataIsSupportStringID(gnCommHandleIndex) = 1 Then
 
                 Do
                     ' The string-ID call needs a 16-character buffer; the text is trimmed after
                     ' the call.
                     strDate = Space(16)
 
-                    FnResult = FK_GetGeneralLogData_StringID(CLng(mnCommHandleIndex), strDate, dwSEnrollNumber, nInOutMode, START)
+                    FnResult = FK_GetGeneralLogData_StringID(gnCommHandleIndex, strDate, dwSEnrollNumber, nInOutMode, START)
 
                     If FnResult <> 1 Then
                         If FnResult = -7 Then
@@ -828,7 +825,7 @@ Public Class Form1
                 Do
                     strDate = ""
 
-                    FnResult = FK_GetGeneralLogData(CInt(mnCommHandleIndex), stdate, dwSEnrollNumber _
+                    FnResult = FK_GetGeneralLogData(gnCommHandleIndex, stdate, dwSEnrollNumber _
                                                     , nInOutMode, START)
 
 
@@ -910,7 +907,7 @@ Public Class Form1
 
             ' Nothing is erased unless the device accepts being disabled. It is enabled again
             ' after the erase, whatever the erase returned.
-            FnResult = FK_EnableDevice(CLng(mnCommHandleIndex), 0)
+            FnResult = FK_EnableDevice(gnCommHandleIndex, 0)
 
             If (FnResult <> 1) Then
                 lblMessage.Text = "No Device"
@@ -919,12 +916,12 @@ Public Class Form1
                 Exit Sub
             End If
 
-            FnResult = FK_EmptyGeneralLogData(CLng(mnCommHandleIndex))
+            FnResult = FK_EmptyGeneralLogData(gnCommHandleIndex)
 
 
             lblMessage.Text = ReturnResultPrint(FnResult)
 
-            FnResult = FK_EnableDevice(CLng(mnCommHandleIndex), 1)
+            FnResult = FK_EnableDevice(gnCommHandleIndex, 1)
 
             Button2.Enabled = True
 
@@ -966,17 +963,17 @@ Public Class Form1
             Application.DoEvents()
 
 
-            FnResult = FK_EnableDevice(CLng(mnCommHandleIndex), 0)
+            FnResult = FK_EnableDevice(gnCommHandleIndex, 0)
             If (FnResult <> 1) Then
                 lblMessage.Text = "No Device"
                 cmdBenumbManager.Enabled = True
                 Exit Sub
             End If
-            FnResult = FK_BenumbAllManager(CLng(mnCommHandleIndex))
+            FnResult = FK_BenumbAllManager(gnCommHandleIndex)
 
             lblMessage.Text = ReturnResultPrint(FnResult)
 
-            FnResult = FK_EnableDevice(CLng(mnCommHandleIndex), 1)
+            FnResult = FK_EnableDevice(gnCommHandleIndex, 1)
             cmdBenumbManager.Enabled = True
         End If
     End Sub
@@ -1110,16 +1107,16 @@ Public Class Form1
         lblMessage.Text = "Working..."
         Application.DoEvents()
 
-        FnResult = FK_EnableDevice(fnCommHandleIndex, 0)
+        FnResult = FK_EnableDevice(gnCommHandleIndex, 0)
         If (FnResult <> 1) Then
             lblMessage.Text = "No Device"
             cmdSetDeviceTime.Enabled = True
             Exit Sub
         End If
         Dim myPcTime = Now()
-        FnResult = FK_SetDeviceTime(fnCommHandleIndex, myPcTime)
+        FnResult = FK_SetDeviceTime(gnCommHandleIndex, myPcTime)
         lblMessage.Text = ReturnResultPrint(FnResult)
-        FnResult = FK_EnableDevice(fnCommHandleIndex, 1)
+        FnResult = FK_EnableDevice(gnCommHandleIndex, 1)
 
         cmdSetDeviceTime.Enabled = True
     End Sub
@@ -1159,7 +1156,6 @@ Public Class Form1
                 End If
             End If
             gnCommHandleIndex = FK_ConnectUSB(vnMachineNumber1, commtype) 'Open the device communication firstly.
-            fnCommHandleIndex = gnCommHandleIndex : mnCommHandleIndex = gnCommHandleIndex
             Dim FnResult As Long
             Dim str As String
             If gnCommHandleIndex > 0 Then
@@ -1172,18 +1168,18 @@ Public Class Form1
                 Application.DoEvents()
 
 
-                FnResult = FK_EnableDevice(CLng(mnCommHandleIndex), 0)
+                FnResult = FK_EnableDevice(gnCommHandleIndex, 0)
                 If (FnResult <> 1) Then
                     lblMessage.Text = "No Device"
                     cmdBenumbManager.Enabled = True
                     dre.Close()
                     Exit Sub
                 End If
-                FnResult = FK_BenumbAllManager(CLng(mnCommHandleIndex))
+                FnResult = FK_BenumbAllManager(gnCommHandleIndex)
 
                 lblMessage.Text = ReturnResultPrint(FnResult)
 
-                FnResult = FK_EnableDevice(CLng(mnCommHandleIndex), 1)
+                FnResult = FK_EnableDevice(gnCommHandleIndex, 1)
                 cmdBenumbManager.Enabled = True
             Else
                 FnResult = gnCommHandleIndex
@@ -1213,7 +1209,6 @@ Public Class Form1
             commtype = Val(1261)
 
             gnCommHandleIndex = FK_ConnectUSB(vnMachineNumber1, commtype) 'Open the device communication firstly.
-            fnCommHandleIndex = gnCommHandleIndex : mnCommHandleIndex = gnCommHandleIndex
             Dim FnResult As Long
 
             If gnCommHandleIndex > 0 Then
@@ -1226,17 +1221,17 @@ Public Class Form1
                 Application.DoEvents()
 
 
-                FnResult = FK_EnableDevice(CLng(mnCommHandleIndex), 0)
+                FnResult = FK_EnableDevice(gnCommHandleIndex, 0)
                 If (FnResult <> 1) Then
                     lblMessage.Text = "No Device"
                     cmdBenumbManager.Enabled = True
                     Exit Sub
                 End If
-                FnResult = FK_BenumbAllManager(CLng(mnCommHandleIndex))
+                FnResult = FK_BenumbAllManager(gnCommHandleIndex)
 
                 lblMessage.Text = ReturnResultPrint(FnResult)
 
-                FnResult = FK_EnableDevice(CLng(mnCommHandleIndex), 1)
+                FnResult = FK_EnableDevice(gnCommHandleIndex, 1)
                 cmdBenumbManager.Enabled = True
             Else
                 FnResult = gnCommHandleIndex
