@@ -749,18 +749,15 @@ Public Class Form1
         LblRe.Text = "0"
         lblAll.Text = "0"
         gridLogView.Items.Clear()
-        Dim str1 As String = ""
-        Dim vDate As Date
-        Dim vtime As Date
-        Dim stdate As Integer
-        Dim START As Date
         Dim dwSEnrollNumber As Integer
+        Dim stdate As Date
+        Dim nVerifyMode As Integer
         Dim nInOutMode As Integer
         Dim Count As Integer
         Dim FnResult As Long
 
 
-        Dim strDate As String = ""
+        Dim strEnrollNumber As String = ""
         Dim aStrPath As String = ""
 
         lblMessage.Text = "در حالا انجام عملیات ..."
@@ -798,9 +795,9 @@ Public Class Form1
                 Do
                     ' The string-ID call needs a 16-character buffer; the text is trimmed after
                     ' the call.
-                    strDate = Space(16)
+                    strEnrollNumber = Space(16)
 
-                    FnResult = FK_GetGeneralLogData_StringID(gnCommHandleIndex, strDate, dwSEnrollNumber, nInOutMode, START)
+                    FnResult = FK_GetGeneralLogData_StringID(gnCommHandleIndex, strEnrollNumber, nVerifyMode, nInOutMode, stdate)
 
                     If FnResult <> 1 Then
                         If FnResult = -7 Then
@@ -808,11 +805,11 @@ Public Class Form1
                         End If
                         Exit Do
                     End If
-                    strDate = Trim(strDate)
-                    Integer.TryParse(strDate, stdate)
-                    FuncSaveToDB(stdate, START.ToString("yyyy/MM/dd HH:mm:ss"), dwSEnrollNumber, nInOutMode)
-                    FnResult = funcShowGeneralLogDataToGrid(Count, strDate, stdate _
-                            , dwSEnrollNumber, nInOutMode, START.ToString("yyyy/MM/dd HH:mm:ss"))
+                    strEnrollNumber = Trim(strEnrollNumber)
+                    Integer.TryParse(strEnrollNumber, dwSEnrollNumber)
+                    FuncSaveToDB(dwSEnrollNumber, stdate.ToString("yyyy/MM/dd HH:mm:ss"), nVerifyMode, nInOutMode)
+                    FnResult = funcShowGeneralLogDataToGrid(Count, strEnrollNumber, dwSEnrollNumber _
+                            , nVerifyMode, nInOutMode, stdate.ToString("yyyy/MM/dd HH:mm:ss"))
                     If FnResult = 0 Then
                         Exit Do
                     End If
@@ -823,10 +820,10 @@ Public Class Form1
 
             Else
                 Do
-                    strDate = ""
+                    strEnrollNumber = ""
 
-                    FnResult = FK_GetGeneralLogData(gnCommHandleIndex, stdate, dwSEnrollNumber _
-                                                    , nInOutMode, START)
+                    FnResult = FK_GetGeneralLogData(gnCommHandleIndex, dwSEnrollNumber, nVerifyMode _
+                                                    , nInOutMode, stdate)
 
 
                     If FnResult <> 1 Then
@@ -836,9 +833,9 @@ Public Class Form1
 
                         Exit Do
                     End If
-                    FuncSaveToDB(stdate, START.ToString("yyyy/MM/dd HH:mm:ss"), dwSEnrollNumber, nInOutMode)
-                    FnResult = funcShowGeneralLogDataToGrid(Count, strDate, stdate _
-                                            , dwSEnrollNumber, nInOutMode, START.ToString("yyyy/MM/dd HH:mm:ss"))
+                    FuncSaveToDB(dwSEnrollNumber, stdate.ToString("yyyy/MM/dd HH:mm:ss"), nVerifyMode, nInOutMode)
+                    FnResult = funcShowGeneralLogDataToGrid(Count, strEnrollNumber, dwSEnrollNumber _
+                                            , nVerifyMode, nInOutMode, stdate.ToString("yyyy/MM/dd HH:mm:ss"))
                     If FnResult = 0 Then
                         Exit Do
                     End If
