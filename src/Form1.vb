@@ -196,7 +196,7 @@ Public Class Form1
         Try
             ' regist returns "" on any failure. Opening with that string throws, which lands in
             ' the Catch and shows the connection settings panel.
-            Dim connection As String = regist().ToString
+            Dim connection As String = regist()
 
 
             objcon.ConnectionString = connection
@@ -348,7 +348,6 @@ Public Class Form1
         Dim strEnrollNumber As String
         Dim Count As Integer
         Dim stdate As Date = Nothing
-        Dim i As Integer
         Dim aStrPath As String = ""
 
         lblMessage.Text = "لطفا منتظر بمانید"
@@ -389,8 +388,7 @@ Public Class Form1
 
         If abUSBFlag Then
         Else
-            i = 0
-            FnResult = FK_LoadGeneralLogData(gnCommHandleIndex, i)
+            FnResult = FK_LoadGeneralLogData(gnCommHandleIndex, 0)
         End If
 
         If FnResult <> 1 Then
@@ -621,10 +619,6 @@ Public Class Form1
 
         If vVerifyMode = 20 Then
             vVerifyMode = 15
-
-        Else
-            vVerifyMode = vVerifyMode
-
         End If
 
         Dim cmdalter1 As SqlCommand = New SqlCommand("insert into " & "ACCHECKINOUT " _
@@ -1000,7 +994,7 @@ Public Class Form1
             Dim server As String = t(0).server
             Dim user1 As String = t(0).User
             Dim pass1 As String = ConvertText(t(0).pass)
-            regist = "  Data Source=" + server.ToString + ""
+            regist = "  Data Source=" + server.ToString
             regist += ";Initial Catalog=GBGVKH; Connection Timeout=100; User ID=" + user1.ToString
             regist += "; password =" + pass1.ToString
             regist += ";"
@@ -1079,8 +1073,8 @@ Public Class Form1
         Dim t As List(Of Srv_record) = ReadStructFromFile(Of Srv_record)(System.IO.Directory.GetCurrentDirectory + "\server750.bin").ToList()
 
         Try
-            lstEnrollData.Items.Add(regist().ToString)
-            objcon.ConnectionString = regist().ToString
+            lstEnrollData.Items.Add(regist())
+            objcon.ConnectionString = regist()
             objcon.Close()
             objcon.Open()
             Panel1.Visible = False
