@@ -39,7 +39,7 @@ Public Class Form1
 
     Private Sub cmdOpenComm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpenComm.Click
         Dim commtype As Long
-        Dim additionalparameter As String
+        Dim strIPAddress As String
         Dim commkey As Integer
         Dim Port As Integer
 
@@ -56,7 +56,7 @@ Public Class Form1
             Dim DevType = dre.Item("ProductType")
             If DevType = 9 Then
                 vnMachineNumber = dre.Item("MachineNumber")
-                additionalparameter = dre.Item("IP")
+                strIPAddress = dre.Item("IP")
                 Port = dre.Item("Port")
                 commkey = dre.Item("CommPassword")
                 commtype = Val(1261)
@@ -80,7 +80,7 @@ Public Class Form1
 
         ' A positive handle means the link is open; zero or below is a result code, checked at the
         ' If further down.
-        gnCommHandleIndex = FK_ConnectNet(vnMachineNumber, additionalparameter, Port, nTimeOut, nProtocolType, commkey, commtype)
+        gnCommHandleIndex = FK_ConnectNet(vnMachineNumber, strIPAddress, Port, nTimeOut, nProtocolType, commkey, commtype)
         DevSerialOk = False
         ' A result of 1 means the product data was read. Only then is the serial compared with the
         ' licensed device list.
@@ -194,9 +194,9 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            ' regist returns "" on any failure. Opening with that string throws, which lands in
-            ' the Catch and shows the connection settings panel.
-            Dim connection As String = regist()
+            ' ReadConnectionString returns "" on any failure. Opening with that string throws,
+            ' which lands in the Catch and shows the connection settings panel.
+            Dim connection As String = ReadConnectionString()
 
 
             objcon.ConnectionString = connection
@@ -988,16 +988,16 @@ Public Class Form1
     ''' current directory, with a 100-second connection timeout. Any error, including a missing
     ''' file, returns "". Only the server name is logged, not the password.
     ''' </summary>
-    Function regist() As String
+    Function ReadConnectionString() As String
         Try
             Dim t As List(Of Srv_record) = ReadStructFromFile(Of Srv_record)(System.IO.Directory.GetCurrentDirectory + "\server750.bin").ToList()
             Dim server As String = t(0).server
             Dim user1 As String = t(0).User
             Dim pass1 As String = ConvertText(t(0).pass)
-            regist = "  Data Source=" + server.ToString
-            regist += ";Initial Catalog=GBGVKH; Connection Timeout=100; User ID=" + user1.ToString
-            regist += "; password =" + pass1.ToString
-            regist += ";"
+            ReadConnectionString = "  Data Source=" + server.ToString
+            ReadConnectionString += ";Initial Catalog=GBGVKH; Connection Timeout=100; User ID=" + user1.ToString
+            ReadConnectionString += "; password =" + pass1.ToString
+            ReadConnectionString += ";"
             Try
                 lstEnrollData.Items.Add("Servername =" + server)
             Catch
@@ -1043,7 +1043,7 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' FileMode.Open throws when the file is missing; regist turns that into "".
+    ''' FileMode.Open throws when the file is missing; ReadConnectionString turns that into "".
     ''' </summary>
     Private Function ReadStructFromFile(Of T)(ByVal filePath As String) As T()
         Using stream As New System.IO.FileStream(filePath, System.IO.FileMode.Open)
@@ -1073,8 +1073,8 @@ Public Class Form1
         Dim t As List(Of Srv_record) = ReadStructFromFile(Of Srv_record)(System.IO.Directory.GetCurrentDirectory + "\server750.bin").ToList()
 
         Try
-            lstEnrollData.Items.Add(regist())
-            objcon.ConnectionString = regist()
+            lstEnrollData.Items.Add(ReadConnectionString())
+            objcon.ConnectionString = ReadConnectionString()
             objcon.Close()
             objcon.Open()
             Panel1.Visible = False
