@@ -1,4 +1,4 @@
-' J13, and J3's refusal rules that need no database.
+' The code helpers, and the licence refusals that need no database.
 Public Class CodeTests
     <Fact>
     Public Sub FEncodeMapsEachCharacterToTwo()

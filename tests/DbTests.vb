@@ -1,4 +1,4 @@
-' J1 to J3 on the SQL Server stand-in.
+' The start, the connection settings and the licence refusals on the SQL Server stand-in.
 <Collection("db")>
 Public Class DbTests
     Inherits FormTest

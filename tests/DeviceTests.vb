@@ -1,4 +1,4 @@
-' J4 to J12 on the SQL Server stand-in and a device file of the test's own.
+' The device, download and USB jobs on the SQL Server stand-in and a device file of the test's own.
 <Collection("db")>
 Public Class DeviceTests
     Inherits FormTest

@@ -1,4 +1,4 @@
-' J1 without the database, through Form1 as the program makes it.
+' The start without the database, through Form1 as the program makes it.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class FormTests
