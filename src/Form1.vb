@@ -752,6 +752,7 @@ Public Class Form1
 
 
         Dim strEnrollNumber As String = ""
+        Dim strDate As String
         Dim aStrPath As String = ""
 
         lblMessage.Text = "در حالا انجام عملیات ..."
@@ -801,9 +802,10 @@ Public Class Form1
                     End If
                     strEnrollNumber = Trim(strEnrollNumber)
                     Integer.TryParse(strEnrollNumber, dwSEnrollNumber)
-                    FuncSaveToDB(dwSEnrollNumber, stdate.ToString("yyyy/MM/dd HH:mm:ss"), nVerifyMode, nInOutMode)
+                    strDate = stdate.ToString("yyyy/MM/dd HH:mm:ss")
+                    FuncSaveToDB(dwSEnrollNumber, strDate, nVerifyMode, nInOutMode)
                     FnResult = funcShowGeneralLogDataToGrid(Count, strEnrollNumber, dwSEnrollNumber _
-                            , nVerifyMode, nInOutMode, stdate.ToString("yyyy/MM/dd HH:mm:ss"))
+                            , nVerifyMode, nInOutMode, strDate)
                     If FnResult = 0 Then
                         Exit Do
                     End If
@@ -827,9 +829,10 @@ Public Class Form1
 
                         Exit Do
                     End If
-                    FuncSaveToDB(dwSEnrollNumber, stdate.ToString("yyyy/MM/dd HH:mm:ss"), nVerifyMode, nInOutMode)
+                    strDate = stdate.ToString("yyyy/MM/dd HH:mm:ss")
+                    FuncSaveToDB(dwSEnrollNumber, strDate, nVerifyMode, nInOutMode)
                     FnResult = funcShowGeneralLogDataToGrid(Count, strEnrollNumber, dwSEnrollNumber _
-                                            , nVerifyMode, nInOutMode, stdate.ToString("yyyy/MM/dd HH:mm:ss"))
+                                            , nVerifyMode, nInOutMode, strDate)
                     If FnResult = 0 Then
                         Exit Do
                     End If
